@@ -657,6 +657,52 @@ Module DBFunctions
       Get_DBName = sDBFErrMsg
     End Function
 
+    ''' <summary>
+    ''' The parameterised path: the values stand in the query as @p0, @p1 and so on. A SELECT fills
+    ''' the table; any other statement is executed, its error message left in sDBFErrMsg.
+    ''' </summary>
+    Function getdataparm(ByVal conn_type As String, ByVal conn_str As String, ByVal m_query As String, ByVal ParamArray m_values() As Object) As DataTable
+         Dim a_conn As Common.DbConnection
+         Dim a_adapter As Common.DbDataAdapter
+         Dim a_cmd As Common.DbCommand
+         Dim a_table As New DataTable("dtTable00")
+
+         sDBFErr = 0
+         sDBFErrMsg = ""
+
+         If conn_type = "MYSQL" Then ' MYSQL
+            a_conn = New MySql.Data.MySqlClient.MySqlConnection(conn_str)
+            a_adapter = New MySql.Data.MySqlClient.MySqlDataAdapter
+         Else ' MSSQL
+            a_conn = New SqlClient.SqlConnection(conn_str)
+            a_adapter = New SqlClient.SqlDataAdapter
+         End If
+         a_cmd = a_conn.CreateCommand()
+         a_cmd.CommandText = m_query
+         a_cmd.CommandTimeout = 0
+         For cntr As Integer = 0 To m_values.Length - 1
+            Dim a_parm As Common.DbParameter = a_cmd.CreateParameter()
+            a_parm.ParameterName = "@p" & cntr
+            a_parm.Value = m_values(cntr)
+            a_cmd.Parameters.Add(a_parm)
+         Next
+         Try
+            a_conn.Open()
+            If Left(UCase(Trim(m_query)), 6) = "SELECT" Then
+               a_adapter.SelectCommand = a_cmd
+               a_adapter.Fill(a_table)
+            Else
+               a_cmd.ExecuteNonQuery()
+            End If
+         Catch ex As Exception
+            sDBFErr = 1
+            sDBFErrMsg = ex.Message.ToString
+         End Try
+         a_conn.Close()
+
+      getdataparm = a_table
+    End Function
+
     Sub SetConnection()
 
       sDBFErr = 0

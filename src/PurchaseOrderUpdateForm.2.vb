@@ -9,7 +9,7 @@ Partial Public Class PurchaseOrderUpdateForm
     ''' lines, then delete the flagged lines. Each step runs only if the one before returned no
     ''' error message.
     ''' </summary>
-    Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSav.Click
+    Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         Dim tbl As DataTable
         Dim xlMsgBox As VariantType
 

@@ -201,24 +201,24 @@ Partial Public Class PurchaseOrderUpdateForm
 
     End Sub
 
-    Private Sub cartamnt_TextChanged(sender As Object, e As EventArgs)
+    Private Sub cartamnt_TextChanged(sender As Object, e As EventArgs) Handles cartamnt.TextChanged
         ' Totals are recomputed only in add or edit mode, so loading a saved document does not
         ' rewrite its stored figures.
         If AddMode < 1 Then Exit Sub
         RefrTotal()
     End Sub
 
-    Private Sub invdiscp_TextChanged(sender As Object, e As EventArgs)
+    Private Sub invdiscp_TextChanged(sender As Object, e As EventArgs) Handles invdiscp.TextChanged
         If AddMode < 1 Then Exit Sub
         RefrTotal()
     End Sub
 
-    Private Sub invdisca_TextChanged(sender As Object, e As EventArgs)
+    Private Sub invdisca_TextChanged(sender As Object, e As EventArgs) Handles invdisca.TextChanged
         If AddMode < 1 Then Exit Sub
         RefrTotal()
     End Sub
 
-    Private Sub cmdCopy_Click(sender As Object, e As EventArgs)
+    Private Sub cmdCopy_Click(sender As Object, e As EventArgs) Handles cmdCopy.Click
         TabControl1.SelectedTab = TabPage1
         ' For a VariantType, Nothing is 0, so this only starts add mode when none is active; the
         ' copied lines stay and only the number is marked new.
@@ -229,7 +229,7 @@ Partial Public Class PurchaseOrderUpdateForm
         ActiForm()
     End Sub
 
-    Private Sub cmdViewUnInvoiced_Click(sender As Object, e As EventArgs)
+    Private Sub cmdViewUnInvoiced_Click(sender As Object, e As EventArgs) Handles cmdViewUnInvoiced.Click
         TabControl1.SelectedTab = TabPage1
         ' Reset before the dialog so a selection left from an earlier help window is not taken as
         ' a choice here.
@@ -270,12 +270,12 @@ Partial Public Class PurchaseOrderUpdateForm
         Me.Close()
     End Sub
 
-    Private Sub roundamnt_TextChanged(sender As Object, e As EventArgs)
+    Private Sub roundamnt_TextChanged(sender As Object, e As EventArgs) Handles roundamnt.TextChanged
         If AddMode < 1 Then Exit Sub
         RefrTotal()
     End Sub
 
-    Private Sub cmdPrvw_Click(sender As Object, e As EventArgs)
+    Private Sub cmdPrvw_Click(sender As Object, e As EventArgs) Handles PreviewButton.Click
         RefrPrnt(1)
     End Sub
 

@@ -711,7 +711,7 @@ Partial Public Class PurchaseOrderUpdateForm
         ConvertToHtmlFileTAX = stringBuilder.ToString
     End Function
 
-    Private Sub cmdInvcsPict_Click(sender As Object, e As EventArgs)
+    Private Sub cmdInvcsPict_Click(sender As Object, e As EventArgs) Handles cmdPrntPict.Click
         RefrPrnt(2)
     End Sub
 End Class
