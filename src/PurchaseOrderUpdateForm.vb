@@ -305,6 +305,7 @@ Partial Public Class PurchaseOrderUpdateForm
             ' The posted-period test compares text, not dates. A voucher date equal to the latest
             ' postdate is refused; only a strictly later date passes. It holds only while sDtQuery
             ' and the stored postdate use the same sortable layout.
+            misErrors = vbEmpty
             dtPd = vochdate.Value
             mPostDate = getitem(dsnCompType, dsnCompStr, "select max(postdate) as postdate from adsetup ")
             ' A null or blank postdate means no period has been posted, so any date passes.
@@ -315,8 +316,6 @@ Partial Public Class PurchaseOrderUpdateForm
                 ans = MsgBox("Cannot delete transactions in Posted Period", , "WARNING")
                 misErrors = misErrors + 1
             End If
-            ' misErrors is not reset before this test, so any count left above zero stops the
-            ' cancel here.
             If misErrors > 0 Then Exit Sub
 
             ans = MsgBox("Are You Sure, Cancel this document ?", vbYesNo, "Question")
