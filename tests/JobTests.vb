@@ -3,19 +3,7 @@ Imports System.Text
 
 ''' <summary>One test a job of shared/JOBS.md, each started from its button or key.</summary>
 Public Class JobTests
-    Implements IDisposable
-
-    ReadOnly TodayText As String = Format(Today, "yyyy-MM-dd")
-
-    Public Sub New()
-        ResetDatabase()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each mForm As Form In Application.OpenForms.Cast(Of Form).ToList()
-            mForm.Dispose()
-        Next
-    End Sub
+    Inherits FormTest
 
     <Fact>
     Public Sub Start_ConnectsAndOpensBrowsing()

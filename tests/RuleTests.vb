@@ -1,18 +1,6 @@
 ''' <summary>The rules the jobs rest on, each reached through the form as a user reaches it.</summary>
 Public Class RuleTests
-    Implements IDisposable
-
-    ReadOnly TodayText As String = Format(Today, "yyyy-MM-dd")
-
-    Public Sub New()
-        ResetDatabase()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each mForm As Form In Application.OpenForms.Cast(Of Form).ToList()
-            mForm.Dispose()
-        Next
-    End Sub
+    Inherits FormTest
 
     Private Function NewOrder() As PurchaseOrderUpdateForm
         Dim mForm As PurchaseOrderUpdateForm = OpenForm()

@@ -130,3 +130,21 @@ Module TestHelpers
     End Function
 
 End Module
+
+''' <summary>Each test starts on a clean test database and closes the forms it opened.</summary>
+Public MustInherit Class FormTest
+    Implements IDisposable
+
+    Protected ReadOnly TodayText As String = Format(Today, "yyyy-MM-dd")
+
+    Public Sub New()
+        ResetDatabase()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each mForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            mForm.Dispose()
+        Next
+    End Sub
+
+End Class
