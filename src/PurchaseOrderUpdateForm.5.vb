@@ -572,9 +572,7 @@ Partial Public Class PurchaseOrderUpdateForm
             stringBuilder.Append("&nbsp;")
             stringBuilder.Append("</td>")
             stringBuilder.Append("<td align='right' valign='top' style='border-bottom: solid 1px blue;'>")
-            ' This row reads tnetamnt, the same text box used in the totals row's Net Amount
-            ' column.
-            stringBuilder.Append(Format(Math.Round(Val(tnetamnt.Text), 2), "#,##0.00"))
+            stringBuilder.Append(Format(Math.Round(Val(valafterdisc.Text), 2), "#,##0.00"))
             stringBuilder.Append("</td>")
             stringBuilder.Append("</tr>")
         End If

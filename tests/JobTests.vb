@@ -170,6 +170,7 @@ Public Class JobTests
     Public Sub PrintAndPrintPict_BuildThePurchaseOrderDocument()
         AddItem("IT1", "PCS", 12, 0, 0, 10)
         AddOrder("000001", TodayText, "IT1 3 10")
+        Sql("update glmast set invdiscp=2,invdisca=0.6")
         Dim mForm As PurchaseOrderUpdateForm = OpenForm("000001")
         Dim mShown As Action(Of Form) = Sub(dialog)
                                             Dim mReport As ShowHTMLRpt = dialog
@@ -182,6 +183,7 @@ Public Class JobTests
         Assert.Contains(">Purchase Order<", mHtml)
         Assert.Contains("POR - 1-000001", mHtml)
         Assert.Contains("Item IT1", mHtml)
+        Assert.Matches("Value After Discount : (<[^>]*>|&nbsp;)*29.40<", mHtml)
         Assert.DoesNotContain("items_IT1.jpg", mHtml)
 
         Answer(Sub() mForm.cmdPrntPict.PerformClick(), CloseDialog(mShown))
