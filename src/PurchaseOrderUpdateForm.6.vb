@@ -59,7 +59,10 @@ Partial Public Class PurchaseOrderUpdateForm
 
     Private Sub BDel1_Click(sender As Object, e As EventArgs) Handles BDel1.Click
         If DataGridView1.CurrentRow Is Nothing Then Exit Sub
-        DataGridView1.Rows.Remove(DataGridView1.CurrentRow)
+        ' The line's DataRow leaves the table, so a following Add-Row cannot bring it back.
+        Dim mLines As DataTable = DataGridView1.DataSource
+        Dim mLine As DataRowView = DataGridView1.CurrentRow.DataBoundItem
+        mLines.Rows.Remove(mLine.Row)
         RefrTotal()
     End Sub
 

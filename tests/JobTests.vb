@@ -116,7 +116,8 @@ Public Class JobTests
     <Fact>
     Public Sub EditUndoAndSave_ReplaceTheStoredOrder()
         AddItem("IT1", "PCS", 12, 0, 0, 10)
-        AddOrder("000001", TodayText, "IT1 3 10")
+        AddItem("IT3", "PCS", 12, 0, 0, 4)
+        AddOrder("000001", TodayText, "IT1 3 10", "IT2 2 7")
         Dim mForm As PurchaseOrderUpdateForm = OpenForm("000001")
 
         mForm.cmdEdt.PerformClick()
@@ -127,13 +128,19 @@ Public Class JobTests
         Assert.False(mForm.SaveButton.Enabled)
 
         mForm.cmdEdt.PerformClick()
+        mForm.DataGridView1.CurrentCell = mForm.DataGridView1.Rows(1).Cells("itemcode")
+        mForm.BDel1.PerformClick()
+        mForm.BAdd1.PerformClick()
+        Assert.Equal({"IT1", ""}, mForm.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("itemcode").Value))
+        TypeCell(mForm.DataGridView1, "itemcode", "IT3")
+        TypeCell(mForm.DataGridView1, "qty", "4")
+        mForm.DataGridView1.CurrentCell = mForm.DataGridView1.Rows(0).Cells("qty")
         TypeCell(mForm.DataGridView1, "qty", "5")
         mForm.remarks.Text = "edited"
         mForm.SaveButton.PerformClick()
         Assert.Equal("edited", Data("select remarks from glmast where vochno='000001'").Rows(0)!remarks)
-        Dim mLines As DataTable = Data("select qty,amount,iscancel from ictran where vochno='000001'")
-        Assert.Equal(1, mLines.Rows.Count)
-        Assert.Equal({"5", "50", "0"}, mLines.Rows(0).ItemArray.Select(Function(v) CStr(v)))
+        Dim mLines As DataTable = Data("select itemcode,qty,amount,iscancel from ictran where vochno='000001' order by tranno")
+        Assert.Equal({"IT1 5 50 0", "IT3 4 16 0"}, mLines.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
     End Sub
 
     <Fact>
