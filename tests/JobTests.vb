@@ -119,6 +119,7 @@ Public Class JobTests
         AddItem("IT3", "PCS", 12, 0, 0, 4)
         AddOrder("000001", TodayText, "IT1 3 10", "IT2 2 7")
         Dim mForm As PurchaseOrderUpdateForm = OpenForm("000001")
+        Dim mGrid As DataGridView = mForm.DataGridView1
 
         mForm.cmdEdt.PerformClick()
         Assert.True(mForm.corrcode.ReadOnly)
@@ -128,14 +129,14 @@ Public Class JobTests
         Assert.False(mForm.SaveButton.Enabled)
 
         mForm.cmdEdt.PerformClick()
-        mForm.DataGridView1.CurrentCell = mForm.DataGridView1.Rows(1).Cells("itemcode")
+        mGrid.CurrentCell = mGrid.Rows(1).Cells("itemcode")
         mForm.BDel1.PerformClick()
         mForm.BAdd1.PerformClick()
-        Assert.Equal({"IT1", ""}, mForm.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("itemcode").Value))
-        TypeCell(mForm.DataGridView1, "itemcode", "IT3")
-        TypeCell(mForm.DataGridView1, "qty", "4")
-        mForm.DataGridView1.CurrentCell = mForm.DataGridView1.Rows(0).Cells("qty")
-        TypeCell(mForm.DataGridView1, "qty", "5")
+        Assert.Equal({"IT1", ""}, mGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("itemcode").Value))
+        TypeCell(mGrid, "itemcode", "IT3")
+        TypeCell(mGrid, "qty", "4")
+        mGrid.CurrentCell = mGrid.Rows(0).Cells("qty")
+        TypeCell(mGrid, "qty", "5")
         mForm.remarks.Text = "edited"
         mForm.SaveButton.PerformClick()
         Assert.Equal("edited", Data("select remarks from glmast where vochno='000001'").Rows(0)!remarks)
