@@ -34,8 +34,8 @@ Partial Public Class PurchaseOrderUpdateForm
             xlMsgBox = MsgBox("Date not properly entered!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
-        ' A header with no item lines is never saved.
-        If misErrors <= 0 And DataGridView1.Rows.Count <= 0 Then
+        ' A header with no item lines is never saved; lines without an item code do not count.
+        If misErrors <= 0 And DataGridView1.Rows.Cast(Of DataGridViewRow).All(Function(r) Len(Trim(r.Cells("itemcode").Value & "")) = 0) Then
             xlMsgBox = MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
@@ -85,13 +85,13 @@ Partial Public Class PurchaseOrderUpdateForm
 
         ' The insert writes only the key and audit columns. The update below fills in the rest for
         ' both new and existing orders.
-        If check_tranexist(dsnCompType, dsnCompStr, "glmast", mQuery) = True Then
+        If check_tranexist(dsnCompType, dsnCompStr, "glmast" & sYearTag, mQuery) = True Then
         Else
-            mQuery = "Insert Into glmast(brancode,vochtype,vochno,"
+            mQuery = "Insert Into glmast" & sYearTag & "(brancode,vochtype,vochno,"
             mQuery = mQuery & "iscancel,cancuser,cancdttm,entruser,entrdttm) "
             mQuery = mQuery & "Values(" & Val(brancode.Text) & ",'" & MySqlHelper.EscapeString(vochtype.Text) & "',"
             mQuery = mQuery & "'" & MySqlHelper.EscapeString(Trim(vochno.Text)) & "',"
-            mQuery = mQuery & "0,'','','" & sUserId & "','" & Format(Now(), "yyyyMMdd hh:mm") & "'"
+            mQuery = mQuery & "0,'','','" & sUserId & "','" & Format(Now(), "yyyyMMdd HH:mm") & "'"
             mQuery = mQuery & ")"
 
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
@@ -126,7 +126,7 @@ Partial Public Class PurchaseOrderUpdateForm
             mQuery = mQuery & "vatno='" & MySqlHelper.EscapeString(Trim(Replace(vatno.Text, "'", ""))) & "',"
             mQuery = mQuery & "iscancel=0,cancuser='',cancdttm='',"
             mQuery = mQuery & "updtuser='" & sUserId & "',"
-            mQuery = mQuery & "updtdttm='" & Format(Now(), "yyyy/MM/dd hh:mm") & "' "
+            mQuery = mQuery & "updtdttm='" & Format(Now(), "yyyy/MM/dd HH:mm") & "' "
             mQuery = mQuery & "where vochtype='" & MySqlHelper.EscapeString(vochtype.Text) & "' and vochno='" & MySqlHelper.EscapeString(vochno.Text) & "' and brancode=" & Val(brancode.Text) & " "
 
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
@@ -137,8 +137,8 @@ Partial Public Class PurchaseOrderUpdateForm
             End If
         End If
         ' Existing lines are flagged as cancelled before the new ones go in. The new lines carry
-        ' iscancel=0, so the later delete removes only the old set. If a step between here and
-        ' that delete stops the save, the old lines stay in the table flagged but not deleted.
+        ' iscancel=0, so the later delete removes only the old set. If the insert fails, the lines
+        ' it got in are removed and the old lines unflagged again.
         If Len(Trim(mErrMessage)) <= 0 Then
             mQuery = "update ictran" & sYearTag & " set iscancel=1 Where vochtype='" & MySqlHelper.EscapeString(vochtype.Text) & "' and vochno='" & MySqlHelper.EscapeString(vochno.Text) & "' and brancode=" & Val(brancode.Text) & " "
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
@@ -169,7 +169,7 @@ Partial Public Class PurchaseOrderUpdateForm
 
                         ' Each line becomes its own INSERT ending in ";". All of them are sent
                         ' together in one exec_sql call below.
-                        strInsIctran = strInsIctran & "Insert Into ictran(brancode,vochtype,vochno,tranno,"
+                        strInsIctran = strInsIctran & "Insert Into ictran" & sYearTag & "(brancode,vochtype,vochno,tranno,"
                         strInsIctran = strInsIctran & "vochdate,locacode,itemcode,itemdesc,pkngunit,"
                         strInsIctran = strInsIctran & "qty,qtyc,qtyp,freeqty,rate,curramnt,exrate,amount,"
                         strInsIctran = strInsIctran & "discpct,discamnt,staxpct,staxamnt,othramnt,netamnt,amtbcomm2,"
@@ -335,11 +335,11 @@ Partial Public Class PurchaseOrderUpdateForm
             Next
         End If
 
-        ' An empty batch can only happen if every grid row lacked an item code. In that case no
-        ' insert runs, and the delete below still removes all the old lines.
+        ' The empty-line check above keeps the batch from being empty.
         If Len(Trim(mErrMessage)) <= 0 And Len(Trim(strInsIctran)) > 0 Then
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, strInsIctran)
             If Len(Trim(mErrMessage)) > 0 Then
+                getdataparm(dsnCompType, dsnCompStr, "Delete From ictran" & sYearTag & " Where iscancel=0 and vochtype=@p0 and vochno=@p1 and brancode=@p2; Update ictran" & sYearTag & " set iscancel=0 Where iscancel=1 and vochtype=@p0 and vochno=@p1 and brancode=@p2", vochtype.Text, vochno.Text, Val(brancode.Text))
                 MsgBox(strInsIctran & " - " & mErrMessage)
                 Exit Sub
             End If

@@ -116,6 +116,13 @@ Public Class RuleTests
         mForm.SaveButton.PerformClick()
         Assert.Equal("000008", mForm.vochno.Text)
         Assert.Equal({"1 IT1", "2 IT2"}, Data("select tranno,itemcode from ictran where vochno='000008' order by tranno").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
+
+        ' A line the table refuses (a code longer than the column) leaves the stored lines as they were.
+        mForm.cmdEdt.PerformClick()
+        mGrid.CurrentCell = mGrid.Rows(1).Cells("itemcode")
+        TypeCell(mGrid, "itemcode", New String("X"c, 31))
+        Answer(Sub() mForm.SaveButton.PerformClick(), Press("OK"))
+        Assert.Equal({"1 IT1 0", "2 IT2 0"}, Data("select tranno,itemcode,iscancel from ictran where vochno='000008' order by tranno").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
     End Sub
 
     <Fact>
