@@ -101,6 +101,7 @@ Module DBFunctions
                   a_oleDbadapter.SelectCommand.CommandType = CommandType.Text
                   a_oleDbadapter.SelectCommand.CommandTimeout = 0
                   a_oleDbadapter.Fill(a_table)
+                  a_oleDBconn.Close()
                   If a_table.Rows.Count > 0 Then
                      If IsDBNull(a_table.Rows(0).Item(0)) Then
                         Return ""
@@ -125,6 +126,7 @@ Module DBFunctions
                   a_MySQLadapter.SelectCommand.CommandType = CommandType.Text
                   a_MySQLadapter.SelectCommand.CommandTimeout = 0
                   a_MySQLadapter.Fill(a_table)
+                  a_MySQLconn.Close()
                   If a_table.Rows.Count > 0 Then
                      If IsDBNull(a_table.Rows(0).Item(0)) Then
                         Return ""
@@ -149,6 +151,7 @@ Module DBFunctions
                   a_MSSQLadapter.SelectCommand.CommandType = CommandType.Text
                   a_MSSQLadapter.SelectCommand.CommandTimeout = 0
                   a_MSSQLadapter.Fill(a_table)
+                  a_MSSQLconn.Close()
                   If a_table.Rows.Count > 0 Then
                      If IsDBNull(a_table.Rows(0).Item(0)) Then
                         Return ""
@@ -716,7 +719,7 @@ Module DBFunctions
       Else
          dsnCompStr = System.IO.File.ReadAllText(sStartupPath & "\myconnection.udl")
 
-         dsnCompStr = System.IO.File.ReadAllText(sStartupPath & "\MyConnection_Local.udl")
+         If System.IO.File.Exists(sStartupPath & "\MyConnection_Local.udl") Then dsnCompStr = System.IO.File.ReadAllText(sStartupPath & "\MyConnection_Local.udl")
 
 
          dsnCompStr = dsnCompStr.Substring(dsnCompStr.LastIndexOf("Provider"))
@@ -726,8 +729,8 @@ Module DBFunctions
          If dsnCompStr.Contains(Chr(13)) Then
             dsnCompStr = Trim(Replace(dsnCompStr, Chr(13), ""))
          End If
-         If dsnCompStr.Contains(Chr(12)) Then
-            dsnCompStr = Trim(Replace(dsnCompStr, Chr(12), ""))
+         If dsnCompStr.Contains(Chr(10)) Then
+            dsnCompStr = Trim(Replace(dsnCompStr, Chr(10), ""))
          End If
          dsnCompStr = Trim(dsnCompStr)
 

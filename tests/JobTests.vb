@@ -15,6 +15,12 @@ Public Class JobTests
         Assert.True(mForm.cmdSwBranch.Enabled)
         Assert.False(mForm.SaveButton.Enabled)
         Assert.False(mForm.cmdEdt.Enabled)
+
+        ' MyConnection_Local.udl is optional beside myconnection.udl.
+        sStartupPath = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "po-start")).FullName
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "testdb", "myconnection.udl"), Path.Combine(sStartupPath, "myconnection.udl"), True)
+        SetConnection()
+        Assert.Equal({"1", "erptest"}, {CStr(sConnSetup), sDBName})
     End Sub
 
     <Fact>

@@ -132,6 +132,8 @@ Public Class RuleTests
         Sql("insert into glmast(brancode,vochtype,vochno,porno,iscancel) values (1,'PUR','000050','000002',0)")
         Sql("insert into adsetup values ('" & Format(Today, "yyyy/MM/dd") & "')")
         Dim mForm As PurchaseOrderUpdateForm = OpenForm("000001")
+        ' With a pool of one connection, a query that kept its connection would stall the next one.
+        dsnCompStr &= "Max Pool Size=1;Connect Timeout=2;"
 
         Answer(Sub() mForm.cmdDel.PerformClick(), Press("OK"))
         Assert.Equal({"Cannot delete transactions in Posted Period"}, Messages)
