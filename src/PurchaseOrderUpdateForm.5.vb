@@ -404,9 +404,8 @@ Partial Public Class PurchaseOrderUpdateForm
                 stringBuilder.Append("<td align='left' valign='top' style='border-bottom:1pt solid blue;'>")
                 stringBuilder.Append("&nbsp;")
                 stringBuilder.Append("</td>")
-                ' itempictcode must not be DBNull here, because converting DBNull to String
-                ' throws.
-                TempImage = dtTable.Rows(MSno)!itempictcode
+                ' An item missing from the item master gives a DBNull itempictcode, taken as blank.
+                TempImage = IIf(IsDBNull(dtTable.Rows(MSno)!itempictcode), "", dtTable.Rows(MSno)!itempictcode)
                 ' Spaces, slashes and CRLF pairs are removed before the file name is built, so "AB
                 ' 12/3" becomes "items_AB123.jpg". A lone CR or LF is left in place.
                 TempImage = Replace(TempImage, " ", "")

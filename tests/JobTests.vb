@@ -202,6 +202,12 @@ Public Class JobTests
 
         Answer(Sub() mForm.cmdPrntPict.PerformClick(), CloseDialog(mShown))
         Assert.Contains("items_IT1.jpg", CallPrivate(mForm, "ConvertToHtmlFileTAX", 1))
+
+        ' A line whose item is not in the item master prints too.
+        AddOrder("000002", TodayText, "GONE 1 5")
+        mForm = OpenForm("000002")
+        Answer(Sub() mForm.cmdPrntPict.PerformClick(), CloseDialog())
+        Assert.Contains("items_.jpg", CallPrivate(mForm, "ConvertToHtmlFileTAX", 1))
     End Sub
 
     <Fact>
