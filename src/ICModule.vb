@@ -42,9 +42,10 @@ Module ICModule
         mQuery = mQuery & "and itemcode='" & Replace(Trim(m_itemcode), "'", "''") & "' and brancode in(" & MBranList & ") "
         mQuery = mQuery & "and isnull(stcktran,0)>=1 "
         mQuery = mQuery & "and vochtype in('OP','IMP','PUR','PRT','INT') "
+        mQuery = mQuery & "and vochtype=@p0 and vochno=@p1 "
 
         Dim mTbl As DataTable
-        mTbl = getdata(dsnCompType, dsnCompStr, mQuery)
+        mTbl = getdataparm(dsnCompType, dsnCompStr, mQuery, m_vochtype, m_vochno)
 
         If mTbl.Rows.Count >= 1 Then
             If IsDBNull(mTbl.Rows(0).Item("costamnt")) Then

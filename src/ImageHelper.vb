@@ -17,7 +17,8 @@ Public Class ImageHelper
     Public Shared Function ImageFromBase64String(base64 As String)
 
         Using ms = New MemoryStream(Convert.FromBase64String(base64))
-            Dim img = Image.FromStream(ms)
+            ' A copy, so the image does not depend on the stream closed below.
+            Dim img = New Bitmap(Image.FromStream(ms))
             ms.Close()
             Return img
         End Using

@@ -41,6 +41,7 @@ Partial Public Class PurchaseOrderUpdateForm
                         Dim popCl As New ADPickDate
                         With popCl
                             .ShowDialog()
+                            .Dispose()
                         End With
                         If SelectPickDate = True Then
                             ' The picked date is stored as yyyyMMdd text, for example 20240131.

@@ -344,8 +344,8 @@ Partial Public Class PurchaseOrderUpdateForm
                     mQuery = mQuery & "Where vochtype='" & Replace(vochtype.Text, "'", "''") & "' and vochno='" & Replace(vochno.Text, "'", "''") & "' and brancode=" & Val(brancode.Text) & " "
                     mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
                 End If
-                ' The link removal runs whatever the updates returned, including after a failure.
-                RemoveGLLink(brancode.Text, vochtype.Text, vochno.Text)
+                ' The link is removed only when every update succeeded.
+                If Len(Trim(mErrMessage)) <= 0 Then RemoveGLLink(brancode.Text, vochtype.Text, vochno.Text)
 
                 If Len(Trim(mErrMessage)) > 0 Then
                     misErrors = misErrors + 1

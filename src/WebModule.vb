@@ -88,13 +88,15 @@ Module WebModule
         ' DownloadData runs outside the Try, so a failed transfer throws to the caller. Only
         ' errors while writing the local file come back as the returned message.
         Dim contentBytes() As Byte = myWebClient.DownloadData(srcFTPuri)
+        Dim newFile As System.IO.FileStream = Nothing
         Try
             ' File.Create truncates an existing file at this path, so a previous download is
             ' replaced.
-            Dim newFile As System.IO.FileStream = System.IO.File.Create(filepath)
+            newFile = System.IO.File.Create(filepath)
             newFile.Write(contentBytes, 0, contentBytes.Length)
             newFile.Close()
         Catch ex As Exception
+            If newFile IsNot Nothing Then newFile.Close()
             Return ex.Message
         End Try
         Return ""
@@ -161,6 +163,9 @@ Module WebModule
 
         Catch ex As Exception
             strError = ex.Message
+            ' The request, with its stream, is aborted and the file released.
+            _FtpWebRequest.Abort()
+            _FileStream.Close()
         End Try
         Return strError
     End Function
