@@ -66,7 +66,7 @@ Partial Public Class PurchaseOrderUpdateForm
         RefrTotal()
     End Sub
 
-    Private Sub CompanyProfileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CompanyProfileToolStripMenuItem.Click
+    Private Sub ExportToExcelToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportToExcelToolStripMenuItem.Click
         Dim ExportFile As New SaveFileDialog With {.Filter = "Excel (*.xls)|*.xls", .FileName = vochtype.Text & vochno.Text & ".xls"}
         If ExportFile.ShowDialog() = DialogResult.OK Then ExportToCsV(DataGridView1, ExportFile.FileName)
     End Sub

@@ -216,7 +216,7 @@ Public Class JobTests
         Dim mFile As String = Path.Combine(Path.GetTempPath(), "po-export.xls")
         File.Delete(mFile)
         Dim mForm As PurchaseOrderUpdateForm = OpenForm("000001")
-        Answer(Sub() mForm.CompanyProfileToolStripMenuItem.PerformClick(),
+        Answer(Sub() mForm.ExportToExcelToolStripMenuItem.PerformClick(),
                Sub(dialog)
                    dialog.Controls.OfType(Of ComboBox).First(Function(c) c.Text.EndsWith(".xls")).Text = mFile
                    dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
