@@ -458,7 +458,7 @@ Module DBFunctions
                sDBFErrMsg = ex.Message.ToString
             End Try
             If sDBFErr <= 0 Then
-               Dim SaveImgTO As OleDb.OleDbDataReader = Nothing
+               Dim a_reader As OleDb.OleDbDataReader = Nothing
                str = ""
                str = "select 1 from " & m_tablename & " "
                str = str & "where " & m_cond & " "
@@ -466,18 +466,18 @@ Module DBFunctions
                a_oleDBcmd.Connection = a_oleDBconn
                a_oleDBcmd.CommandText = str
                Try
-                  SaveImgTO = a_oleDBcmd.ExecuteReader()
+                  a_reader = a_oleDBcmd.ExecuteReader()
                Catch ex As Exception
                   sDBFErr = 1
                   sDBFErrMsg = ex.Message.ToString
                End Try
                If Len(Trim(sDBFErrMsg)) <= 0 Then
-                  If SaveImgTO.Read Then
+                  If a_reader.Read Then
                      MtypeExist = True
                   End If
                End If
-               If SaveImgTO IsNot Nothing Then
-                  SaveImgTO.Close()
+               If a_reader IsNot Nothing Then
+                  a_reader.Close()
                End If
                a_oleDBconn.Close()
             End If
@@ -492,7 +492,7 @@ Module DBFunctions
                sDBFErrMsg = ex.Message.ToString
             End Try
             If sDBFErr <= 0 Then
-               Dim SaveImgTO As MySql.Data.MySqlClient.MySqlDataReader = Nothing
+               Dim a_reader As MySql.Data.MySqlClient.MySqlDataReader = Nothing
                str = ""
                str = "select 1 from " & m_tablename & " "
                str = str & "where " & m_cond & " "
@@ -500,18 +500,18 @@ Module DBFunctions
                a_MySQLcmd.Connection = a_MySQLconn
                a_MySQLcmd.CommandText = str
                Try
-                  SaveImgTO = a_MySQLcmd.ExecuteReader()
+                  a_reader = a_MySQLcmd.ExecuteReader()
                Catch ex As Exception
                   sDBFErr = 1
                   sDBFErrMsg = ex.Message.ToString
                End Try
                If Len(Trim(sDBFErrMsg)) <= 0 Then
-                  If SaveImgTO.Read Then
+                  If a_reader.Read Then
                      MtypeExist = True
                   End If
                End If
-               If SaveImgTO IsNot Nothing Then
-                  SaveImgTO.Close()
+               If a_reader IsNot Nothing Then
+                  a_reader.Close()
                End If
                a_MySQLconn.Close()
             End If
@@ -525,26 +525,26 @@ Module DBFunctions
                sDBFErrMsg = ex.Message.ToString
             End Try
             If sDBFErr <= 0 Then
-               Dim str11 As String = ""
-               str11 = "select 1 from " & m_tablename & " "
-               str11 = str11 & "where " & m_cond & " "
+               str = ""
+               str = "select 1 from " & m_tablename & " "
+               str = str & "where " & m_cond & " "
                a_MSSQLcmd = New SqlClient.SqlCommand
                a_MSSQLcmd.Connection = a_MSSQLconn
-               a_MSSQLcmd.CommandText = str11
-               Dim SaveImgTO As SqlClient.SqlDataReader = Nothing
+               a_MSSQLcmd.CommandText = str
+               Dim a_reader As SqlClient.SqlDataReader = Nothing
                Try
-                  SaveImgTO = a_MSSQLcmd.ExecuteReader()
+                  a_reader = a_MSSQLcmd.ExecuteReader()
                Catch ex As Exception
                   sDBFErr = 1
                   sDBFErrMsg = ex.Message.ToString
                End Try
                If Len(Trim(sDBFErrMsg)) <= 0 Then
-                  If SaveImgTO.Read Then
+                  If a_reader.Read Then
                      MtypeExist = True
                   End If
                End If
-               If SaveImgTO IsNot Nothing Then
-                  SaveImgTO.Close()
+               If a_reader IsNot Nothing Then
+                  a_reader.Close()
                End If
                a_MSSQLconn.Close()
             End If
