@@ -145,26 +145,26 @@ Module CommModule
         Dim sHeaders As String = ""
         Dim cntr As Integer
         For c As Integer = 0 To dGV.Columns.Count - 1
-            sHeaders = sHeaders.ToString() + Convert.ToString(dGV.Columns(c).DataPropertyName) + vbTab
+            sHeaders = sHeaders + dGV.Columns(c).DataPropertyName + vbTab
         Next
-        stOutput += sHeaders + Convert.ToString(vbCrLf)
+        stOutput += sHeaders + vbCrLf
         For cntr = 0 To dGV.RowCount - 1
             Dim stLine As String = ""
             For rCntr As Integer = 0 To dGV.Rows(cntr).Cells.Count - 1
                 If rCntr = 0 Then
-                    stLine = stLine.ToString() + Left(Trim(Convert.ToString(dGV.Rows(cntr).Cells(rCntr).Value)), 10) + vbTab
+                    stLine = stLine + Left(Trim(Convert.ToString(dGV.Rows(cntr).Cells(rCntr).Value)), 10) + vbTab
                 Else
-                    stLine = stLine.ToString() + Convert.ToString(dGV.Rows(cntr).Cells(rCntr).Value) + vbTab
+                    stLine = stLine + Convert.ToString(dGV.Rows(cntr).Cells(rCntr).Value) + vbTab
                 End If
 
             Next
-            stOutput += stLine + Convert.ToString(vbCrLf)
+            stOutput += stLine + vbCrLf
         Next
         Dim Enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(1254)
         Dim byData() As Byte = Enc.GetBytes(stOutput)
         Dim output As New FileStream(filename, FileMode.Create)
 
-        Dim writer As New BinaryWriter(DirectCast(output, Stream))
+        Dim writer As New BinaryWriter(output)
         writer.Write(byData, 0, byData.Length)
         writer.Flush()
         writer.Close()

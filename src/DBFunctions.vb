@@ -36,7 +36,7 @@ Module DBFunctions
                     a_oleDBconn.Open()
                 Catch ex As Exception
                     sDBFErr = 1
-                    sDBFErrMsg = ex.Message.ToString
+                    sDBFErrMsg = ex.Message
                 End Try
                 a_oleDBconn.Close()
             ElseIf conn_type = "MYSQL" Then ' MYSQL
@@ -46,7 +46,7 @@ Module DBFunctions
                     a_MySQLconn.Open()
                 Catch ex As Exception
                     sDBFErr = 1
-                    sDBFErrMsg = ex.Message.ToString
+                    sDBFErrMsg = ex.Message
                 End Try
                 a_MySQLconn.Close()
             Else ' MSSQL
@@ -56,7 +56,7 @@ Module DBFunctions
                     a_MSSQLconn.Open()
                 Catch ex As Exception
                     sDBFErr = 1
-                    sDBFErrMsg = ex.Message.ToString
+                    sDBFErrMsg = ex.Message
                 End Try
                 a_MSSQLconn.Close()
             End If
@@ -94,7 +94,7 @@ Module DBFunctions
                   a_oleDBconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_oleDbadapter = New OleDb.OleDbDataAdapter(m_query, a_oleDBconn)
@@ -119,7 +119,7 @@ Module DBFunctions
                   a_MySQLconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_MySQLadapter = New MySql.Data.MySqlClient.MySqlDataAdapter(m_query, a_MySQLconn)
@@ -144,7 +144,7 @@ Module DBFunctions
                   a_MSSQLconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_MSSQLadapter = New SqlClient.SqlDataAdapter(m_query, a_MSSQLconn)
@@ -196,7 +196,7 @@ Module DBFunctions
                   a_oleDBconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_oleDbadapter = New OleDb.OleDbDataAdapter(m_query, a_oleDBconn)
@@ -214,7 +214,7 @@ Module DBFunctions
                   a_MySQLconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_MySQLadapter = New MySql.Data.MySqlClient.MySqlDataAdapter(m_query, a_MySQLconn)
@@ -232,7 +232,7 @@ Module DBFunctions
                   a_MSSQLconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_MSSQLadapter = New SqlClient.SqlDataAdapter(m_query, a_MSSQLconn)
@@ -288,7 +288,7 @@ Module DBFunctions
                   a_oleDBconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_oleDbadapter = New OleDb.OleDbDataAdapter(m_query, a_oleDBconn)
@@ -306,7 +306,7 @@ Module DBFunctions
                   a_MySQLconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_MySQLadapter = New MySql.Data.MySqlClient.MySqlDataAdapter(m_query, a_MySQLconn)
@@ -324,7 +324,7 @@ Module DBFunctions
                   a_MSSQLconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_MSSQLadapter = New SqlClient.SqlDataAdapter(m_query, a_MSSQLconn)
@@ -367,7 +367,7 @@ Module DBFunctions
                   a_oleDBconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_oleDBcmd = New OleDb.OleDbCommand
@@ -377,7 +377,7 @@ Module DBFunctions
                   Try
                      a_oleDBcmd.ExecuteNonQuery()
                   Catch ex As Exception
-                     sDBFErrMsg = ex.Message.ToString
+                     sDBFErrMsg = ex.Message
                   End Try
                   a_oleDBconn.Close()
                End If
@@ -388,7 +388,7 @@ Module DBFunctions
                   a_MySQLconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_MySQLcmd = New MySql.Data.MySqlClient.MySqlCommand
@@ -398,7 +398,7 @@ Module DBFunctions
                   Try
                      a_MySQLcmd.ExecuteNonQuery()
                   Catch ex As Exception
-                     sDBFErrMsg = ex.Message.ToString
+                     sDBFErrMsg = ex.Message
                   End Try
                   a_MySQLconn.Close()
                End If
@@ -409,7 +409,7 @@ Module DBFunctions
                   a_MSSQLconn.Open()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If sDBFErr <= 0 Then
                   a_MSSQLcmd = New SqlClient.SqlCommand
@@ -419,7 +419,7 @@ Module DBFunctions
                   Try
                      a_MSSQLcmd.ExecuteNonQuery()
                   Catch ex As Exception
-                     sDBFErrMsg = ex.Message.ToString
+                     sDBFErrMsg = ex.Message
                   End Try
                   a_MSSQLconn.Close()
                End If
@@ -455,7 +455,7 @@ Module DBFunctions
                a_oleDBconn.Open()
             Catch ex As Exception
                sDBFErr = 1
-               sDBFErrMsg = ex.Message.ToString
+               sDBFErrMsg = ex.Message
             End Try
             If sDBFErr <= 0 Then
                Dim a_reader As OleDb.OleDbDataReader = Nothing
@@ -469,7 +469,7 @@ Module DBFunctions
                   a_reader = a_oleDBcmd.ExecuteReader()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If Len(Trim(sDBFErrMsg)) <= 0 Then
                   If a_reader.Read Then
@@ -489,7 +489,7 @@ Module DBFunctions
                a_MySQLconn.Open()
             Catch ex As Exception
                sDBFErr = 1
-               sDBFErrMsg = ex.Message.ToString
+               sDBFErrMsg = ex.Message
             End Try
             If sDBFErr <= 0 Then
                Dim a_reader As MySql.Data.MySqlClient.MySqlDataReader = Nothing
@@ -503,7 +503,7 @@ Module DBFunctions
                   a_reader = a_MySQLcmd.ExecuteReader()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If Len(Trim(sDBFErrMsg)) <= 0 Then
                   If a_reader.Read Then
@@ -522,7 +522,7 @@ Module DBFunctions
                a_MSSQLconn.Open()
             Catch ex As Exception
                sDBFErr = 1
-               sDBFErrMsg = ex.Message.ToString
+               sDBFErrMsg = ex.Message
             End Try
             If sDBFErr <= 0 Then
                str = ""
@@ -536,7 +536,7 @@ Module DBFunctions
                   a_reader = a_MSSQLcmd.ExecuteReader()
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                If Len(Trim(sDBFErrMsg)) <= 0 Then
                   If a_reader.Read Then
@@ -573,10 +573,10 @@ Module DBFunctions
                a_oleDBconn.ConnectionString = conn_str
                Try
                   a_oleDBconn.Open()
-                  sDBFErrMsg = a_oleDBconn.DataSource.ToString
+                  sDBFErrMsg = a_oleDBconn.DataSource
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                a_oleDBconn.Close()
             ElseIf conn_type = "MYSQL" Then ' MYSQL
@@ -584,10 +584,10 @@ Module DBFunctions
                a_MySQLconn.ConnectionString = conn_str
                Try
                   a_MySQLconn.Open()
-                  sDBFErrMsg = a_MySQLconn.DataSource.ToString
+                  sDBFErrMsg = a_MySQLconn.DataSource
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                a_MySQLconn.Close()
             Else ' MSSQL
@@ -595,10 +595,10 @@ Module DBFunctions
                a_MSSQLconn.ConnectionString = conn_str
                Try
                   a_MSSQLconn.Open()
-                  sDBFErrMsg = a_MSSQLconn.DataSource.ToString
+                  sDBFErrMsg = a_MSSQLconn.DataSource
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                a_MSSQLconn.Close()
             End If
@@ -626,10 +626,10 @@ Module DBFunctions
                a_oleDBconn.ConnectionString = conn_str
                Try
                   a_oleDBconn.Open()
-                  sDBFErrMsg = a_oleDBconn.Database.ToString
+                  sDBFErrMsg = a_oleDBconn.Database
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                a_oleDBconn.Close()
             ElseIf conn_type = "MYSQL" Then ' MYSQL
@@ -637,10 +637,10 @@ Module DBFunctions
                a_MySQLconn.ConnectionString = conn_str
                Try
                   a_MySQLconn.Open()
-                  sDBFErrMsg = a_MySQLconn.Database.ToString
+                  sDBFErrMsg = a_MySQLconn.Database
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                a_MySQLconn.Close()
             Else ' MSSQL
@@ -648,10 +648,10 @@ Module DBFunctions
                a_MSSQLconn.ConnectionString = conn_str
                Try
                   a_MSSQLconn.Open()
-                  sDBFErrMsg = a_MSSQLconn.Database.ToString
+                  sDBFErrMsg = a_MSSQLconn.Database
                Catch ex As Exception
                   sDBFErr = 1
-                  sDBFErrMsg = ex.Message.ToString
+                  sDBFErrMsg = ex.Message
                End Try
                a_MSSQLconn.Close()
             End If
@@ -699,7 +699,7 @@ Module DBFunctions
             End If
          Catch ex As Exception
             sDBFErr = 1
-            sDBFErrMsg = ex.Message.ToString
+            sDBFErrMsg = ex.Message
          End Try
          a_conn.Close()
 

@@ -45,7 +45,7 @@ Partial Public Class PurchaseOrderUpdateForm
                         End With
                         If SelectPickDate = True Then
                             ' The picked date is stored as yyyyMMdd text, for example 20240131.
-                            DataGridView1.CurrentRow.Cells("REFDATE").Value = Format((sPickDate), "yyyyMMdd")
+                            DataGridView1.CurrentRow.Cells("REFDATE").Value = Format(sPickDate, "yyyyMMdd")
                         End If
                     ElseIf UCase(.Columns(.CurrentCell.ColumnIndex).Name) = "PROJCODE" Then
                         DataGridView1.CurrentRow.Cells("projcode").Value = HelpShow("projcode", Me.Name, "", "projcode", Val(brancode.Text), "")
@@ -670,7 +670,7 @@ Partial Public Class PurchaseOrderUpdateForm
                     DataGridView1.CurrentRow.Cells("staxamnt").Value = Math.Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     DataGridView1.CurrentRow.Cells("netamnt").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                     DataGridView1.CurrentRow.Cells("invdisca").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("invdiscp").Value), 100), 2)
-                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name.ToUpper) = "RATE" Then
+                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name) = "RATE" Then
                     ' A negative rate is rejected before any amount is recomputed.
                     If Val(DataGridView1.CurrentRow.Cells("rate").Value) < 0 Then
                         mErrMessage = "Negative Rate is not allowed!"
@@ -683,8 +683,8 @@ Partial Public Class PurchaseOrderUpdateForm
                     DataGridView1.CurrentRow.Cells("staxamnt").Value = Math.Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     DataGridView1.CurrentRow.Cells("netamnt").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                     DataGridView1.CurrentRow.Cells("invdisca").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("invdiscp").Value), 100), 2)
-                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name.ToUpper) = "AMOUNT" Then
-                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name.ToUpper) = "DISCPCT" Then
+                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name) = "AMOUNT" Then
+                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name) = "DISCPCT" Then
 
                     ' Only the fields that depend on the discount percent are recomputed. The
                     ' amount is left as it is.
@@ -692,23 +692,23 @@ Partial Public Class PurchaseOrderUpdateForm
                     DataGridView1.CurrentRow.Cells("staxamnt").Value = Math.Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     DataGridView1.CurrentRow.Cells("netamnt").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                     DataGridView1.CurrentRow.Cells("invdisca").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("invdiscp").Value), 100), 2)
-                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name.ToUpper) = "DISCAMNT" Then
+                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name) = "DISCAMNT" Then
 
                     ' A discount amount typed by the user is kept as entered. Only tax, net and
                     ' invoice discount are derived from it.
                     DataGridView1.CurrentRow.Cells("staxamnt").Value = Math.Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     DataGridView1.CurrentRow.Cells("netamnt").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                     DataGridView1.CurrentRow.Cells("invdisca").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("invdiscp").Value), 100), 2)
-                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name.ToUpper) = "STAXPCT" Then
+                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name) = "STAXPCT" Then
                     DataGridView1.CurrentRow.Cells("staxamnt").Value = Math.Round((Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value)) * Calc_Divide(Val(DataGridView1.CurrentRow.Cells("staxpct").Value), 100), 2)
                     DataGridView1.CurrentRow.Cells("netamnt").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                     DataGridView1.CurrentRow.Cells("invdisca").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("invdiscp").Value), 100), 2)
-                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name.ToUpper) = "STAXAMNT" Then
+                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name) = "STAXAMNT" Then
                     ' A tax amount typed by the user is kept as entered, and net is rebuilt around
                     ' it.
                     DataGridView1.CurrentRow.Cells("netamnt").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) - Val(DataGridView1.CurrentRow.Cells("discamnt").Value) + Val(DataGridView1.CurrentRow.Cells("staxamnt").Value), 2)
                     DataGridView1.CurrentRow.Cells("invdisca").Value = Math.Round(Val(DataGridView1.CurrentRow.Cells("amount").Value) * calcDiv(Val(DataGridView1.CurrentRow.Cells("invdiscp").Value), 100), 2)
-                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name.ToUpper) = "NETAMNT" Then
+                ElseIf UCase(DataGridView1.Columns(.CurrentCell.ColumnIndex).Name) = "NETAMNT" Then
 
                 End If
             End With

@@ -106,7 +106,7 @@ Partial Public Class PurchaseOrderUpdateForm
 
         If Len(Trim(mErrMessage)) <= 0 Then
             mQuery = "Update glmast" & sYearTag & " Set "
-            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
             mQuery = mQuery & "squoteno='',"
             mQuery = mQuery & "porno='',"
             mQuery = mQuery & "corrcode='" & MySqlHelper.EscapeString(corrcode.Text) & "',"
@@ -180,7 +180,7 @@ Partial Public Class PurchaseOrderUpdateForm
                         strInsIctran = strInsIctran & "trantype,iscancel) "
 
                         strInsIctran = strInsIctran & "Values(" & Val(brancode.Text) & ",'" & MySqlHelper.EscapeString(vochtype.Text) & "','" & MySqlHelper.EscapeString(vochno.Text) & "'," & mtranno & ","
-                        strInsIctran = strInsIctran & "'" & Format(vochdate.Value, "yyyy/MM/dd").ToString & "',"
+                        strInsIctran = strInsIctran & "'" & Format(vochdate.Value, "yyyy/MM/dd") & "',"
                         'locacode
                         strInsIctran = strInsIctran & "0,"
 

@@ -31,7 +31,7 @@ Partial Public Class PurchaseOrderUpdateForm
         Next J
         ' Net total is amount less line discount plus tax, e.g. 1000 - 50 + 85.5 = 1035.5; tax
         ' stays inside the base used for the invoice discount.
-        tnetamnt.Text = Math.Round(Val(Val(tamount.Text) - Val(tdiscamnt.Text)) + Val(tstaxamnt.Text), 2)
+        tnetamnt.Text = Math.Round(Val(tamount.Text) - Val(tdiscamnt.Text) + Val(tstaxamnt.Text), 2)
         ' A nonzero percentage overrides any typed invoice discount amount, which is recomputed
         ' here from the net total, e.g. 10% of 1035.5 = 103.55.
         If Val(invdiscp.Text) <> 0 Then

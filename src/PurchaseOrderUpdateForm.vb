@@ -63,7 +63,7 @@ Partial Public Class PurchaseOrderUpdateForm
                 ' browse.
                 If AddMode = vbNull Then
                     vochno.Text = "**NEW**"
-                    vochdate.Value = Format(mCurrDate, sDTDefaultFMT).ToString
+                    vochdate.Value = Format(mCurrDate, sDTDefaultFMT)
                 End If
             Else
                 If Len(Trim(vochno.Text)) <> 0 Then
@@ -80,7 +80,7 @@ Partial Public Class PurchaseOrderUpdateForm
                         isCancel.Visible = IIf(IsDBNull(mDtaTbl.Rows(0)!iscancel), False, IIf(mDtaTbl.Rows(0)!iscancel <= 0, False, True))
 
                         vochno.Text = IIf(IsDBNull(mDtaTbl.Rows(0)!vochno), "", mDtaTbl.Rows(0)!vochno)
-                        vochdate.Value = Format(mDtaTbl.Rows(0)!vochdate, sDTDefaultFMT).ToString
+                        vochdate.Value = Format(mDtaTbl.Rows(0)!vochdate, sDTDefaultFMT)
                         corrcode.Text = IIf(IsDBNull(mDtaTbl.Rows(0)!corrcode), "", mDtaTbl.Rows(0)!corrcode)
                         prtyname.Text = IIf(IsDBNull(mDtaTbl.Rows(0)!prtyname), "", mDtaTbl.Rows(0)!prtyname)
                         address.Text = IIf(IsDBNull(mDtaTbl.Rows(0)!address), "", mDtaTbl.Rows(0)!address)
