@@ -4,7 +4,6 @@ Imports System.Data.DataTable
 Imports System.IO
 
 Module CommModule
-    Dim mQuery As String
 
     Public Function Calc_Divide(ByVal f_numeric1 As Double, ByVal f_numeric2 As Double) As Double
         If f_numeric1 <> 0 And f_numeric2 <> 0 Then

@@ -12,7 +12,6 @@ Module MainModule
     Public sReportLimitDays As Integer = 0
     Public sSalesPers As Integer = 0
     Public sSperCode As String = ""
-    Public scompnameprint As String = ""
     ' Lookup results: HelpShow, FindUnInvoiced and ADPickDate leave the pick here.
     Public sHelpSele As Boolean = False
     Public sHelpText As String = ""

@@ -15,7 +15,6 @@ Partial Public Class PurchaseOrderUpdateForm
         Dim mPackSize As Decimal
         Dim mWtPunit As Decimal
         Dim mFraction As Decimal
-        Dim mQtyQt As Decimal
         Dim mQtyWt As Decimal
         Dim mQtySet As Decimal
         Dim mQtyBx As Decimal
@@ -538,7 +537,6 @@ Partial Public Class PurchaseOrderUpdateForm
                     mPackSize = Val(packsize.Text)
                     mWtPunit = Val(wtpunit.Text)
                     mFraction = 0
-                    mQtyQt = 0
                     mQtyWt = 0
                     mQtySet = 0
                     mQtyBx = 0
@@ -606,11 +604,6 @@ Partial Public Class PurchaseOrderUpdateForm
                     mWtPunit = 0
                     mPackSize = Val(packsize.Text)
                     mWtPunit = Val(wtpunit.Text)
-                    Dim mFractionE As Decimal = 0
-                    Dim mQtyQtE As Decimal = 0
-                    Dim mQtyWtE As Decimal = 0
-                    Dim mQtySetE As Decimal = 0
-                    Dim mQtyBxE As Decimal = 0
                     mFraction = calcDiv(mWtPunit, mPackSize)
                     ' For a unit not listed here, mqty1 keeps the current qty, so QTY is written
                     ' back unchanged.
@@ -648,11 +641,6 @@ Partial Public Class PurchaseOrderUpdateForm
                     mWtPunit = 0
                     mPackSize = Val(packsize.Text)
                     mWtPunit = Val(wtpunit.Text)
-                    Dim mFractionE As Decimal = 0
-                    Dim mQtyQtE As Decimal = 0
-                    Dim mQtyWtE As Decimal = 0
-                    Dim mQtySetE As Decimal = 0
-                    Dim mQtyBxE As Decimal = 0
                     mFraction = calcDiv(mWtPunit, mPackSize)
                     Select Case UCase(mUnit)
                         Case "SQM"

@@ -11,7 +11,6 @@ Partial Public Class PurchaseOrderUpdateForm
     ''' </summary>
     Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         Dim tbl As DataTable
-        Dim xlMsgBox As VariantType
 
         ' Party details are reloaded from the account master before saving, so the stored name,
         ' address and phone follow the account code and not manual edits.
@@ -31,17 +30,17 @@ Partial Public Class PurchaseOrderUpdateForm
         ' a time.
         misErrors = 0
         If misErrors <= 0 And IsDBNull(vochdate.Value) Then
-            xlMsgBox = MsgBox("Date not properly entered!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Date not properly entered!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
         ' A header with no item lines is never saved; lines without an item code do not count.
         If misErrors <= 0 And DataGridView1.Rows.Cast(Of DataGridViewRow).All(Function(r) Len(Trim(r.Cells("itemcode").Value & "")) = 0) Then
-            xlMsgBox = MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
         ' An all-blank party code counts as missing.
         If misErrors <= 0 And Len(Trim(corrcode.Text)) <= 0 Then
-            xlMsgBox = MsgBox("Invalid Party Code, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Invalid Party Code, Document cannot be Saved!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
 
@@ -55,14 +54,11 @@ Partial Public Class PurchaseOrderUpdateForm
         misErrors = 0
         mErrMessage = ""
 
-        Dim mdocdate As String
-        mdocdate = Format(vochdate.Value, "yyyyMMdd")
-
         Dim mchkperd As Boolean
         mchkperd = ChckPerd(vochdate.Value)
         ' The date must pass the period check, or nothing is written.
         If Not mchkperd = True Then
-            xlMsgBox = MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
 
@@ -150,12 +146,8 @@ Partial Public Class PurchaseOrderUpdateForm
 
 
         Dim strInsIctran As String
-        Dim mpartcode As String
-        Dim mNetTot As Double
 
         strInsIctran = ""
-        mpartcode = ""
-        mNetTot = 0
 
         If Len(Trim(mErrMessage)) <= 0 Then
             ' Line numbers start at 1 and count only rows with an item code. For grid rows A,

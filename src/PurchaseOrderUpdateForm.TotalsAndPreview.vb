@@ -65,8 +65,6 @@ Partial Public Class PurchaseOrderUpdateForm
             Dim mDiscAmnt As Double = 0
             For J As Integer = 0 To DataGridView1.Rows.Count - 1
                 DataGridView1.Rows(J).Cells("invdiscp").Value = mDiscAmnt
-                Dim mAmount As Double = Val(DataGridView1.Rows(J).Cells("amount").Value) _
-                    - Val(DataGridView1.Rows(J).Cells("discamnt").Value)
                 Dim mDiscAmnt2 As Double = 0
                 DataGridView1.Rows(J).Cells("invdisca").Value = mDiscAmnt2
             Next J
@@ -84,7 +82,6 @@ Partial Public Class PurchaseOrderUpdateForm
         ' This local table hides the form-level dtTable, which is left unchanged here.
         Dim dtTable As DataTable
         Dim dtItem As DataTable
-        Dim mgodown As Integer = 0
         ' Stock is the signed sum of qty times drcrsign per branch and store; cancelled rows and
         ' rows without stcktran=1 are left out.
         mQuery = "select a.brancode,a.locacode,b.LocaDesc as StoreName,sum(isnull(a.qty,0)*isnull(a.drcrsign,0)) as Stock "
@@ -324,7 +321,6 @@ Partial Public Class PurchaseOrderUpdateForm
             MsgBox("Data not exist for selected criteria")
             Exit Sub
         End If
-        Dim scompnamecover As String = Trim(scompnameprint)
         If destout = 2 Then
             Me.Cursor = Cursors.Default
             Dim mHTMLFile As String = ""
