@@ -354,7 +354,7 @@ Partial Public Class PurchaseOrderUpdateForm
             ' The saved date is kept for the next entry before the form leaves edit mode.
             mCurrDate = vochdate.Value
 
-            AddMode = 0
+            AddMode = vbEmpty
             CurRec = VariantType.Null
             RefrForm()
             ActiForm()
@@ -366,7 +366,7 @@ Partial Public Class PurchaseOrderUpdateForm
     ''' </summary>
     Private Sub cmdrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRev.Click
         CurRec = VariantType.Empty
-        AddMode = 0
+        AddMode = vbEmpty
         InitReco()
     End Sub
 
@@ -380,7 +380,7 @@ Partial Public Class PurchaseOrderUpdateForm
         mass = HelpShow("vochno", Me.Name, vochtype.Text, "vochno", Val(brancode.Text), "")
         If Len(Trim(mass)) <> 0 Then
             vochno.Text = mass
-            AddMode = 0
+            AddMode = vbEmpty
             InitReco()
         End If
     End Sub
@@ -413,7 +413,7 @@ Partial Public Class PurchaseOrderUpdateForm
 
         If Len(Trim(mbillno)) <> 0 Then
             vochno.Text = mbillno
-            AddMode = 0
+            AddMode = vbEmpty
             InitReco()
         End If
 
@@ -447,7 +447,7 @@ Partial Public Class PurchaseOrderUpdateForm
 
         If Len(Trim(mbillno)) <> 0 Then
             vochno.Text = mbillno
-            AddMode = 0
+            AddMode = vbEmpty
             InitReco()
         End If
     End Sub

@@ -179,8 +179,8 @@ Partial Public Class PurchaseOrderUpdateForm
         cmdSwBranch.Text = mBrCode & " - " & mBrName
         ' Clearing the mode and record pointer before InitReco makes it reload rather than keep
         ' the old branch's record.
-        AddMode = Nothing
-        CurRec = Nothing
+        AddMode = vbEmpty
+        CurRec = vbEmpty
         InitReco()
     End Sub
 
@@ -217,10 +217,10 @@ Partial Public Class PurchaseOrderUpdateForm
 
     Private Sub cmdCopy_Click(sender As Object, e As EventArgs) Handles cmdCopy.Click
         TabControl1.SelectedTab = TabPage1
-        ' For a VariantType, Nothing is 0, so this only starts add mode when none is active; the
-        ' copied lines stay and only the number is marked new.
-        If AddMode = Nothing Then
-            AddMode = 1
+        ' This only starts add mode when none is active; the copied lines stay and only the
+        ' number is marked new.
+        If AddMode = vbEmpty Then
+            AddMode = vbNull
             vochno.Text = "**NEW**"
         End If
         ActiForm()
@@ -243,7 +243,7 @@ Partial Public Class PurchaseOrderUpdateForm
             ' Closing the dialog with an empty number leaves the current document untouched.
             If Len(Trim(pNo)) = 0 Then Exit Sub
             vochno.Text = pNo
-            AddMode = Nothing
+            AddMode = vbEmpty
             InitReco()
         End If
     End Sub
