@@ -371,15 +371,15 @@ Partial Public Class PurchaseOrderUpdateForm
     End Sub
 
     Private Sub cmdFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFind.Click
-        Dim mass As String
+        Dim mbillno As String
 
         TabControl1.SelectedTab = TabPage1
-        mass = ""
+        mbillno = ""
 
         ' If the lookup returns nothing, the form stays on the current voucher.
-        mass = HelpShow("vochno", Me.Name, vochtype.Text, "vochno", Val(brancode.Text), "")
-        If Len(Trim(mass)) <> 0 Then
-            vochno.Text = mass
+        mbillno = HelpShow("vochno", Me.Name, vochtype.Text, "vochno", Val(brancode.Text), "")
+        If Len(Trim(mbillno)) <> 0 Then
+            vochno.Text = mbillno
             AddMode = vbEmpty
             InitReco()
         End If
