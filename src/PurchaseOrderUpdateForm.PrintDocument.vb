@@ -1,8 +1,5 @@
 Imports MySql.Data.MySqlClient
 Imports System
-Imports DynamicPDF.HTMLConverter
-Imports DynamicPDF
-Imports DynamicPDF.InfoEnums
 
 Partial Public Class PurchaseOrderUpdateForm
     Inherits System.Windows.Forms.Form
