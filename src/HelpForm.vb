@@ -46,7 +46,7 @@ Public Class HelpForm
 End Class
 
 ''' <summary>
-''' The branch's uncancelled vouchers of one type that no uncancelled PUR links to through porno.
+''' The branch's uncancelled vouchers of one type that no uncancelled PUR of the branch links to through porno.
 ''' </summary>
 Public Class FindUnInvoiced
     Inherits HelpForm
@@ -62,7 +62,7 @@ Public Class FindUnInvoiced
     End Sub
 
     Protected Overrides Sub OnLoad(e As EventArgs)
-        HelpTable = getdataparm(dsnCompType, dsnCompStr, "select a.vochno,a.vochdate,a.prtyname from glmast a where a.brancode=@p0 and a.vochtype=@p1 and (a.iscancel is null or a.iscancel<=0) and not exists(select 1 from glmast b where (b.iscancel is null or b.iscancel<=0) and b.vochtype='PUR' and b.porno=a.vochno) order by a.vochno", Val(brancode.Text), vochtype.Text)
+        HelpTable = getdataparm(dsnCompType, dsnCompStr, "select a.vochno,a.vochdate,a.prtyname from glmast a where a.brancode=@p0 and a.vochtype=@p1 and (a.iscancel is null or a.iscancel<=0) and not exists(select 1 from glmast b where (b.iscancel is null or b.iscancel<=0) and b.brancode=a.brancode and b.vochtype='PUR' and b.porno=a.vochno) order by a.vochno", Val(brancode.Text), vochtype.Text)
         MyBase.OnLoad(e)
     End Sub
 

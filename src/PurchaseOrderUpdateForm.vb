@@ -135,12 +135,12 @@ Partial Public Class PurchaseOrderUpdateForm
 
         ' "**NEW**" and blank numbers give Val = 0, so a new order never looks up an invoice.
         If Val(vochno.Text) > 0 Then
-            ' A POR links to an uncancelled PUR through porno. Any other type links to an SLS
+            ' A POR links to an uncancelled PUR of its branch through porno. Any other type links to an SLS
             ' through squoteno. Only the first match is shown.
             If vochtype.Text = "POR" Then
-                mQuery = "Select * from glmast where (iscancel is null or iscancel<=0) and vochtype='PUR' and porno='" & Replace(Trim(vochno.Text), "'", "''") & "' "
+                mQuery = "Select * from glmast where (iscancel is null or iscancel<=0) and brancode=" & Val(brancode.Text) & " and vochtype='PUR' and porno='" & Replace(Trim(vochno.Text), "'", "''") & "' "
             Else
-                mQuery = "Select * from glmast where (iscancel is null or iscancel<=0) and vochtype='SLS' and squoteno='" & Replace(Trim(vochno.Text), "'", "''") & "' "
+                mQuery = "Select * from glmast where (iscancel is null or iscancel<=0) and brancode=" & Val(brancode.Text) & " and vochtype='SLS' and squoteno='" & Replace(Trim(vochno.Text), "'", "''") & "' "
             End If
 
             mDT = getdata(dsnCompType, dsnCompStr, mQuery)

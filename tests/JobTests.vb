@@ -65,7 +65,7 @@ Public Class JobTests
         AddOrder("000001", TodayText, "IT1 1 5")
         AddOrder("000002", TodayText, "IT1 1 5")
         AddOrder("000003", TodayText, "IT1 1 5")
-        Sql("insert into glmast(brancode,vochtype,vochno,porno,iscancel) values (1,'PUR','000050','000001',0),(1,'PUR','000051','000003',1)")
+        Sql("insert into glmast(brancode,vochtype,vochno,porno,iscancel) values (1,'PUR','000050','000001',0),(1,'PUR','000051','000003',1),(2,'PUR','000052','000002',0)")
         Dim mForm As PurchaseOrderUpdateForm = OpenForm()
         Answer(Sub() mForm.cmdViewUnInvoiced.PerformClick(),
                Pick("", Sub(list) Assert.Equal({"000002", "000003"}, list.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("vochno").Value)))))
