@@ -6,4 +6,9 @@ cd "$(dirname "$0")"
 bash stubs/SqlServer/start.sh erptest
 dotnet build tests -v q
 cd tests/bin/Debug/net48
-MONO_IOMAP=all xvfb-run -a mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" POUPDTPORIXVOTIA.Tests.dll -parallel none
+# Xvfb picks a free display and writes its number once it takes connections; no signal handshake.
+exec 3< <(Xvfb -displayfd 1 -nolisten tcp -screen 0 640x480x8 2>/dev/null)
+xvfb=$!
+trap 'kill $xvfb' EXIT
+read -r display <&3
+DISPLAY=:$display MONO_IOMAP=all mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" POUPDTPORIXVOTIA.Tests.dll -parallel none
